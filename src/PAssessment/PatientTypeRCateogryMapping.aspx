@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="PatientTypeRCateogryMapping.aspx.vb" Inherits="PAssessment_PatientTypeRCateogryMapping" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="PatientTypeRCateogryMapping.aspx.vb" Inherits="PAssessment_PatientTypeRCateogryMapping" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 <html xmlns="http://www.w3.org/1999/xhtml">
@@ -54,7 +54,7 @@
 
     <div id="divParameter" class="TabSectionsGap" style="width: 100%;">
         <div style="width: 80%; margin: 0 auto;">
-            <asp:UpdatePanel ID="UpdParameter" runat="server" style="width: 100%; height:100%;  margin-top:0px!important;">
+            <asp:UpdatePanel ID="UpdParameter" runat="server">
                 <ContentTemplate>
 
                     <div>
@@ -158,7 +158,7 @@
 
             </asp:UpdatePanel>
         </div>
-                  <asp:UpdatePanel ID="UpdatePanel1" runat="server" style="width: 100%;  margin-top:0px!important;" UpdateMode="Always">
+                  <asp:UpdatePanel ID="UpdatePanel1" runat="server" UpdateMode="Always">
             <ContentTemplate>
                 <div class="Buttondiv" style="width: 98%; margin: 0 auto;">
 
