@@ -363,8 +363,8 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
 
                         With RptRoomCategory.Controls(RptRoomCategory.Controls.Count - 1).Controls(0)
                             CType(.FindControl("txtroomcatname"), TextBox).Text = ""
-                            CType(.FindControl("txtITEMactiveList"), HtmlInputText).Value = ""
-                            CType(.FindControl("txtITEMhideList"), HtmlInputText).Value = ""
+                            CType(.FindControl("txtITEMactiveList"), HtmlInputHidden).Value = ""
+                            CType(.FindControl("txtITEMhideList"), HtmlInputHidden).Value = ""
 
                         End With
 

@@ -46,6 +46,15 @@ Public Class PageTests
     End Sub
 
     <Fact>
+    Public Sub ClearsEntryRow()
+        Dim page As New Browser()
+        page.Post("hidpatCode", "PT01", "txtroomcatname", "Private Room", "txtITEMhideList", "RC03", "imgClear", Nothing)
+        Assert.Equal({""}, page.Values("txtroomcatname"))
+        Assert.Equal({""}, page.Values("txtITEMhideList"))
+        Assert.DoesNotContain("ShowError('Warning'", page.Html)
+    End Sub
+
+    <Fact>
     Public Sub DeletesRowAndRenumbers()
         Dim page As New Browser()
         page.Post("hidpatCode", "PT01", "__EVENTTARGET", "btndisp")
