@@ -21,6 +21,16 @@ if [ -n "$missing" ]; then
 fi
 dotnet build "$root/src/App.vbproj"
 
+# jQuery and jQuery UI from npm, copied to where the page links them (jquery-ui.js less the
+# require line that a browser cannot run).
+(cd "$root" && npm ci --no-audit --no-fund)
+theme=$root/src/jqueryui/css/cupertino
+mkdir -p "$theme"
+cp "$root/node_modules/jquery/dist/jquery.js" "$root/src/Script/jquery.js"
+sed "/require('jquery')/d" "$root/node_modules/jquery-ui/jquery-ui.js" > "$root/src/Script/jquery-ui.js"
+cp "$root/node_modules/jquery-ui/themes/cupertino/jquery-ui.css" "$theme/jquery-ui-1.10.0.custom.css"
+cp -r "$root/node_modules/jquery-ui/themes/cupertino/images" "$theme/"
+
 db=$root/src/App_Data/PAssessment.db
 [ "$mode" = test ] && rm -f "$db"
 [ -f "$db" ] || sqlite3 "$db" < "$root/src/App_Data/PAssessment.sql"

@@ -63,4 +63,11 @@ Public Class Browser
         Return Regex.Match(tag, "\s" & name & "=""([^""]*)""").Groups(1).Value
     End Function
 
+    ''' <summary>
+    ''' Posts a JSON body to a method of the page's lookup service, as the page's script does.
+    ''' </summary>
+    Public Function Lookup(ByVal method As String, ByVal json As String) As String
+        Dim service As String = Url.Replace("PatientTypeRCateogryMapping.aspx", "PAssessmentLookup.asmx/") & method
+        Return Client.PostAsync(service, New StringContent(json, Text.Encoding.UTF8, "application/json")).Result.Content.ReadAsStringAsync().Result
+    End Function
 End Class

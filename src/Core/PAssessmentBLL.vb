@@ -1,5 +1,3 @@
-Imports Cylaza.Mediware.CAS.Domain
-
 Namespace Cylaza.Mediware.CAS.Core
     ''' <summary>
     ''' Reads and saves the patient type to room category mapping in the SQLite database that the
@@ -60,7 +58,7 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' Makes the items the whole saved mapping of the patient type in their cost centers, in one
         ''' transaction. Returns False, with the error logged, when nothing was saved.
         ''' </summary>
-        Public Function InsertMapping(ByVal data As MappingDTO) As Boolean
+        Public Function InsertMapping(ByVal data As Domain.MappingDTO) As Boolean
             Try
                 Using con As SqliteConnection = Connect(), tran As SqliteTransaction = con.BeginTransaction()
                     For Each costCenter As String In data.ItemList.Select(Function(item) item.MH_CODE).Distinct()
@@ -70,7 +68,7 @@ Namespace Cylaza.Mediware.CAS.Core
                             cmd.ExecuteNonQuery()
                         End Using
                     Next
-                    For Each item As PatientRoomcatMappingDto In data.ItemList
+                    For Each item As Domain.PatientRoomcatMappingDto In data.ItemList
                         Using cmd As New SqliteCommand("INSERT INTO PatientRoomCategory (PT_CODE, RC_CODE, MH_CODE, US_CODE) VALUES (@pt, @rc, @mh, @us)", con, tran)
                             cmd.Parameters.AddWithValue("@pt", item.PT_CODE)
                             cmd.Parameters.AddWithValue("@rc", item.RC_CODE)
