@@ -1,18 +1,14 @@
 ''' <summary>
-''' The page's lookup service, asked as the page's script asks it, against the seeded names.
+''' The page's lookup service, asked as the page's script asks it, against the seeded names: a typed
+''' part that matches two names, and one that matches none.
 ''' </summary>
 Public Class LookupTests
-    <Fact>
-    Public Sub PatientTypesWhoseNameContainsText()
+    <Theory>
+    <InlineData("PatientTypes", "ra", "[[""PT03"",""Corporate""],[""PT01"",""General""]]")>
+    <InlineData("RoomCategories", "private", "[[""RC03"",""Private Room""],[""RC02"",""Semi Private""]]")>
+    Public Sub ListsCodeAndNameOfThoseWhoseNameContainsText(ByVal method As String, ByVal text As String, ByVal expected As String)
         Dim page As New Browser()
-        Assert.Equal("{""d"":[[""PT03"",""Corporate""],[""PT01"",""General""]]}", page.Lookup("PatientTypes", "{""text"":""ra""}"))
-        Assert.Equal("{""d"":[]}", page.Lookup("PatientTypes", "{""text"":""xyz""}"))
-    End Sub
-
-    <Fact>
-    Public Sub RoomCategoriesWhoseNameContainsText()
-        Dim page As New Browser()
-        Assert.Equal("{""d"":[[""RC03"",""Private Room""],[""RC02"",""Semi Private""]]}", page.Lookup("RoomCategories", "{""text"":""private""}"))
-        Assert.Equal("{""d"":[]}", page.Lookup("RoomCategories", "{""text"":""xyz""}"))
+        Assert.Equal("{""d"":" & expected & "}", page.Lookup(method, "{""text"":""" & text & """}"))
+        Assert.Equal("{""d"":[]}", page.Lookup(method, "{""text"":""xyz""}"))
     End Sub
 End Class
