@@ -36,13 +36,14 @@ Public Class Browser
     ''' </summary>
     Public Sub Post(ByVal ParamArray pairs() As String)
         Dim form As New Dictionary(Of String, String)
-        For Each field In Inputs().Where(Function(i) i.Type <> "image" AndAlso i.Type <> "submit" AndAlso i.Type <> "button")
+        Dim fields = Inputs().ToList()
+        For Each field In fields.Where(Function(i) i.Type <> "image" AndAlso i.Type <> "submit" AndAlso i.Type <> "button")
             form(field.Key) = field.Value
         Next
         form("DRPhospital") = CostCenter()
         For p As Integer = 0 To pairs.Length - 1 Step 2
             Dim ending As String = pairs(p)
-            Dim name As String = If(Inputs().Select(Function(i) i.Key).FirstOrDefault(Function(k) k.EndsWith("$" & ending)), ending)
+            Dim name As String = If(fields.Select(Function(i) i.Key).FirstOrDefault(Function(k) k.EndsWith("$" & ending)), ending)
             If pairs(p + 1) Is Nothing Then
                 form(name & ".x") = "5"
                 form(name & ".y") = "5"
