@@ -217,6 +217,7 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
 
             Dim GFSS As New GenFunction
             GFSS.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            RunScript("ShowError('Error','Sorry, Unable to save...Something went wrong ');")
         End Try
 
     End Function
@@ -327,7 +328,7 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
 
 
                             RptRoomCategory.Controls(RptRoomCategory.Controls.Count - 1).Controls(0).FindControl("txtroomcatname").Focus()
-                            RunScript("$('#rptItemSelection_txtroomcatname').click();")
+                            RunScript("$('input[id$=_txtroomcatname]').click();")
                         End With
 
                     Case "DeleteRow"
@@ -357,7 +358,7 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
                         RptRoomCategory.DataBind()
 
 
-                        RunScript("$('#rptItemSelection_txtroomcatname').focus();$('#rptItemSelection_txtroomcatname').click();", True)
+                        RunScript("$('input[id$=_txtroomcatname]').focus();$('input[id$=_txtroomcatname]').click();", True)
 
                     Case "clearBaseRow"
 
