@@ -25,31 +25,31 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
 
         Dim Helper As PAssessmentBLL = New PAssessmentBLL()
         Dim results As DataTable
-        Dim Heosp As String
+        Dim hospCode As String
         Dim rowCounter As Integer = 0
         results = New DataTable()
         Dim patCode As String = ""
-        Heosp = ""
+        hospCode = ""
         Try
 
             patCode = hidpatCode.Value
-            Heosp = DRPhospital.SelectedValue
-            results = Helper.LoadPatMapping(patCode, Heosp)
+            hospCode = DRPhospital.SelectedValue
+            results = Helper.LoadPatMapping(patCode, hospCode)
             ' Slno numbers the loaded rows 1..n in table order; three rows get 1, 2 and 3.
             If results.Rows.Count > 0 Then
                 results.Columns.Add("Slno")
 
 
-                Dim rowplan As DataRow
+                Dim row As DataRow
 
                 'Using enumerator as rows
                 rowCounter = 0
 
-                For Each rowplan In results.Select
+                For Each row In results.Select
                     rowCounter = rowCounter + 1
-                    rowplan("Slno") = rowCounter
+                    row("Slno") = rowCounter
 
-                Next rowplan
+                Next row
 
                 RptRoomCategory.DataSource = results
                 RptRoomCategory.DataBind()
@@ -108,8 +108,8 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
             RptRoomCategory.DataBind()
             FillRepeater = True
         Catch ex As Exception
-            Dim GFSS As New GenFunction
-            GFSS.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            Dim GenFun As New GenFunction
+            GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
 
     End Function
@@ -158,7 +158,7 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
             Dim Repeatrecord As List(Of PatientRoomcatMappingDto) = New List(Of PatientRoomcatMappingDto)()
             Dim pos As Integer
             Dim Helper As PAssessmentBLL = New PAssessmentBLL()
-            Dim GFN As New GenFunction()
+            Dim GenFun As New GenFunction()
             Dim Budget As New DataTable()
             Dim detailsave As Boolean = False
             Dim Saved As Boolean = False
@@ -203,7 +203,7 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
             ' After a successful save the hospital is reset to the session default and the grid is
             ' emptied.
             If detailsave Then
-                GFN.RunScript(Me, "ShowError('Info','Mapping Saved Successfully ');", True)
+                GenFun.RunScript(Me, "ShowError('Info','Mapping Saved Successfully ');", True)
                 DRPhospital.SelectedValue = Session("HoCode")
                 clear()
             Else
@@ -215,8 +215,8 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
         Catch ex As Exception
 
 
-            Dim GFSS As New GenFunction
-            GFSS.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            Dim GenFun As New GenFunction
+            GenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
             RunScript("ShowError('Error','Sorry, Unable to save...Something went wrong ');")
         End Try
 
@@ -246,12 +246,12 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
             Dim i As Integer
             Dim pos As Integer
             Dim dupitem As Boolean
-            Dim ColumnCount As Integer
+            Dim rowCounter As Integer
 
             Try
 
                 BlankTable = New DataTable
-                ColumnCount = 0
+                rowCounter = 0
                 i = 0
                 dupitem = False
                 BlankTable.Columns.Add("SLno")
@@ -280,8 +280,8 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
                             BlankTable.Clear()
                             For pos = 0 To RptRoomCategory.Items.Count - 1
                                 dRows = BlankTable.NewRow()
-                                ColumnCount = ColumnCount + 1
-                                dRows.Item("SLno") = ColumnCount
+                                rowCounter = rowCounter + 1
+                                dRows.Item("SLno") = rowCounter
                                 dRows.Item("RC_CODE") = CType(.Items(pos).FindControl("hidroomCode"), HtmlInputHidden).Value
 
                                 dRows.Item("RCC_DESC") = CType(.Items(pos).FindControl("hidroomcatname"), HtmlInputHidden).Value
@@ -298,9 +298,9 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
                                 dRows = BlankTable.Select("SLno='" & CType(.FindControl("hidFootItemSlno"), HtmlInputHidden).Value.Replace("'", "''") & "'").FirstOrDefault()
                             ElseIf BlankTable.Select("RC_CODE='" & CType(.FindControl("txtITEMhideList"), HtmlInputHidden).Value.Replace("'", "''") & "'").Count = 0 Then
                                 dRows = BlankTable.NewRow()
-                                ColumnCount = ColumnCount + 1
+                                rowCounter = rowCounter + 1
 
-                                dRows.Item("SlNo") = ColumnCount
+                                dRows.Item("SlNo") = rowCounter
                             Else
                                 RunScript("ShowError('Warning','Item already added');")
 
@@ -342,8 +342,8 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
                                 ' row 3 as row 2.
                                 If e.CommandArgument <> CType(.Items(pos).FindControl("hidSLno"), HtmlInputHidden).Value Then
                                     dRows = BlankTable.NewRow()
-                                    ColumnCount = ColumnCount + 1
-                                    dRows.Item("SLno") = ColumnCount
+                                    rowCounter = rowCounter + 1
+                                    dRows.Item("SLno") = rowCounter
                                     dRows.Item("RC_CODE") = CType(.Items(pos).FindControl("hidroomCode"), HtmlInputHidden).Value
                                     dRows.Item("RCC_DESC") = CType(.Items(pos).FindControl("hidroomcatname"), HtmlInputHidden).Value
 
