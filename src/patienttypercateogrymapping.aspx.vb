@@ -10,7 +10,6 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
     Inherits System.Web.UI.Page
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim GenFun As New GenFunction
         If Not IsPostBack Then
             ' Order matters. The hospital list must be bound and selected before Listvalues reads
             ' DRPhospital.SelectedValue.
@@ -113,17 +112,16 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
         End Try
 
     End Function
-    Private Sub RunScript(ByVal [Script] As String, Optional ByVal addScriptTag As Boolean = False)
+    Private Sub RunScript(ByVal script As String, Optional ByVal addScriptTag As Boolean = False)
         ' When true, the script is deferred until the document is ready.
         If (addScriptTag) Then
-            [Script] = "$(document).ready(function() {   " + [Script] + "});"
+            script = "$(document).ready(function() {   " + script + "});"
         End If
         ' The key is the current second plus a random number, so several scripts registered in one
         ' request get distinct keys. ScriptManager keeps only the first block for a given type and
         ' key.
-        ScriptManager.RegisterClientScriptBlock(DirectCast(Me,
-                    System.Web.UI.Page), Me.GetType(),
-                    DateTime.Now.ToString("yyyyMMddHHmmss") + CStr(Rnd(1500)), [Script], True)
+        ScriptManager.RegisterClientScriptBlock(Me, Me.GetType(),
+                    DateTime.Now.ToString("yyyyMMddHHmmss") + CStr(Rnd(1500)), script, True)
     End Sub
     Public Sub initializeDatas()
         Try
@@ -159,9 +157,7 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
             Dim pos As Integer
             Dim Helper As PAssessmentBLL = New PAssessmentBLL()
             Dim GenFun As New GenFunction()
-            Dim Budget As New DataTable()
             Dim detailsave As Boolean = False
-            Dim Saved As Boolean = False
             ' Text still in the footer entry box is pushed through the AddRow command first, so
             ' the pending category is in Items before the save loop reads them. If AddRow rejects
             ' it (blank patient type, blank box, duplicate), the save still goes on with the rows
@@ -243,17 +239,13 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
 
             Dim BlankTable As DataTable
             Dim dRows As DataRow
-            Dim i As Integer
             Dim pos As Integer
-            Dim dupitem As Boolean
             Dim rowCounter As Integer
 
             Try
 
                 BlankTable = New DataTable
                 rowCounter = 0
-                i = 0
-                dupitem = False
                 BlankTable.Columns.Add("SLno")
                 BlankTable.Columns.Add("RC_CODE")
                 BlankTable.Columns.Add("RCC_DESC")
@@ -286,8 +278,6 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
 
                                 dRows.Item("RCC_DESC") = CType(.Items(pos).FindControl("hidroomcatname"), HtmlInputHidden).Value
 
-                                i = dRows.Item("SLno")
-
                                 BlankTable.Rows.Add(dRows)
                             Next pos
                         End With
@@ -300,7 +290,7 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
                                 dRows = BlankTable.NewRow()
                                 rowCounter = rowCounter + 1
 
-                                dRows.Item("SlNo") = rowCounter
+                                dRows.Item("SLno") = rowCounter
                             Else
                                 RunScript("ShowError('Warning','Item already added');")
 
@@ -311,8 +301,6 @@ Partial Class PAssessment_PatientTypeRCateogryMapping
                             End If
                             dRows.Item("RC_CODE") = CType(.FindControl("txtITEMhideList"), HtmlInputHidden).Value
                             dRows.Item("RCC_DESC") = CType(.FindControl("txtroomcatname"), TextBox).Text
-
-                            i = dRows.Item("SLno")
                             ' This runs after the row's values are set. An edited row already in
                             ' the table matches itself and is not added twice, while a new
                             ' detached row is added.
